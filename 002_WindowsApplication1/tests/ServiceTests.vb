@@ -1,0 +1,39 @@
+' Ports 1221 and 99 are fixed by the code, so these tests stay in one class and run in turn.
+Public Class ServiceTests
+    <Fact>
+    Public Sub TcpServiceReturnsWhatTheClientSent()
+        Dim service As New TcpService()
+        service.StartListener()
+        Dim text As New String("x"c, 3000)
+        Dim wait = Task.Run(Function() service.WaitForTCP())
+        Using client As New TcpClient("127.0.0.1", 1221)
+            client.GetStream().Write(Encoding.ASCII.GetBytes(text), 0, text.Length)
+        End Using
+        Assert.True(wait.Wait(5000))
+        service.StopListener()
+        Assert.Equal(text, CStr(wait.Result))
+    End Sub
+
+    <Fact>
+    Public Sub WaitForUdpReturnsOneDatagramOnPort99()
+        Dim wait = Task.Run(Function() New UdpService().WaitForUDP())
+        Using sender As New UdpClient()
+            For i = 1 To 50
+                sender.Send(Encoding.ASCII.GetBytes("hello"), 5, "127.0.0.1", 99)
+                If wait.Wait(100) Then Exit For
+            Next
+        End Using
+        Assert.Equal("hello", CStr(wait.Result))
+    End Sub
+
+    <Fact>
+    Public Sub SendUdpSendsToPort99OfTheHost()
+        Using receiver As New UdpClient(New IPEndPoint(IPAddress.Loopback, 99))
+            receiver.Client.ReceiveTimeout = 5000
+            Call New UdpService().SendUDP("hello", "127.0.0.1")
+            Dim from As IPEndPoint = Nothing
+            Assert.Equal("hello", Encoding.ASCII.GetString(receiver.Receive(from)))
+            Assert.Equal(99, from.Port)
+        End Using
+    End Sub
+End Class
