@@ -32,6 +32,7 @@ Public Class ReceiverTests
                 If wait.Wait(100) Then Exit For
             Next
         End Using
+        Assert.True(wait.IsCompleted)
         Assert.Equal("hello", CStr(wait.Result))
     End Sub
 End Class

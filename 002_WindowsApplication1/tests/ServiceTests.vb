@@ -23,6 +23,7 @@ Public Class ServiceTests
                 If wait.Wait(100) Then Exit For
             Next
         End Using
+        Assert.True(wait.IsCompleted)
         Assert.Equal("hello", CStr(wait.Result))
     End Sub
 
