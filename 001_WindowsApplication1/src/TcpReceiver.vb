@@ -20,18 +20,21 @@ Public Class TcpReceiver
     End Sub
     Function WaitForTCP()
         tcpclient = tcplist.AcceptTcpClient()
-        Dim stream As NetworkStream = tcpclient.GetStream()
-        Dim bytes(1024) As Byte
-        Dim data As String = Nothing
-        Dim i As Int32
-        i = stream.Read(bytes, 0, bytes.Length)
-        ' Read returns zero only once the sender closes, so no data yields Nothing.
-        While (i <> 0)
-            data = data + System.Text.ASCIIEncoding.ASCII.GetString(bytes, 0, i)
+        Try
+            Dim stream As NetworkStream = tcpclient.GetStream()
+            Dim bytes(1024) As Byte
+            Dim data As String = Nothing
+            Dim i As Int32
             i = stream.Read(bytes, 0, bytes.Length)
-        End While
-        tcpclient.Close()
-        Return data
+            ' Read returns zero only once the sender closes, so no data yields Nothing.
+            While (i <> 0)
+                data = data + System.Text.ASCIIEncoding.ASCII.GetString(bytes, 0, i)
+                i = stream.Read(bytes, 0, bytes.Length)
+            End While
+            Return data
+        Finally
+            tcpclient.Close()
+        End Try
     End Function
 
 

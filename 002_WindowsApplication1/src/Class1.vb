@@ -26,21 +26,24 @@ Public Class TcpService
     Public Function WaitForTCP()
         ' Blocks until a client connects. StartListener must have been called first.
         tcpclient = tcplist.AcceptTcpClient()
-        Dim NewStream As System.Net.Sockets.NetworkStream = tcpclient.GetStream()
-        Beep()
-        ' VB array bounds are inclusive, so this buffer holds 1025 bytes.
-        Dim bytes(1024) As Byte
-        Dim data As String = Nothing
-        Dim numBytesRead As Integer
-        numBytesRead = NewStream.Read(bytes, 0, bytes.Length)
-        ' Loop to receive all the data sent by the client.
-        While numBytesRead <> 0
-            ' ASCII decoding turns any byte above 127 into "?".
-            data = data + System.Text.Encoding.ASCII.GetString(bytes, 0, numBytesRead)
+        Try
+            Dim NewStream As System.Net.Sockets.NetworkStream = tcpclient.GetStream()
+            Beep()
+            ' VB array bounds are inclusive, so this buffer holds 1025 bytes.
+            Dim bytes(1024) As Byte
+            Dim data As String = Nothing
+            Dim numBytesRead As Integer
             numBytesRead = NewStream.Read(bytes, 0, bytes.Length)
-        End While
-        tcpclient.Close()
-        Return data
+            ' Loop to receive all the data sent by the client.
+            While numBytesRead <> 0
+                ' ASCII decoding turns any byte above 127 into "?".
+                data = data + System.Text.Encoding.ASCII.GetString(bytes, 0, numBytesRead)
+                numBytesRead = NewStream.Read(bytes, 0, bytes.Length)
+            End While
+            Return data
+        Finally
+            tcpclient.Close()
+        End Try
     End Function
    
 End Class
@@ -56,9 +59,10 @@ Public Class UdpService
         Return post
     End Function
     Public Sub SendUDP(ByVal msg As String, ByVal host As String)
-        Dim udpclient As New System.Net.Sockets.UdpClient(99)
-        Dim msgbyte As Byte() = System.Text.Encoding.ASCII.GetBytes(msg)
-        udpclient.Send(msgbyte, msgbyte.Length, host, 99)
-        udpclient.Close()
+        ' Sends from a free local port, so that a WaitForUDP on port 99 here can still receive.
+        Using udpclient As New System.Net.Sockets.UdpClient()
+            Dim msgbyte As Byte() = System.Text.Encoding.ASCII.GetBytes(msg)
+            udpclient.Send(msgbyte, msgbyte.Length, host, 99)
+        End Using
     End Sub
 End Class

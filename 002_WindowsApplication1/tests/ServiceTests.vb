@@ -28,13 +28,14 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Public Sub SendUdpSendsToPort99OfTheHost()
-        Using receiver As New UdpClient(New IPEndPoint(IPAddress.Loopback, 99))
-            receiver.Client.ReceiveTimeout = 5000
-            Call New UdpService().SendUDP("hello", "127.0.0.1")
-            Dim from As IPEndPoint = Nothing
-            Assert.Equal("hello", Encoding.ASCII.GetString(receiver.Receive(from)))
-            Assert.Equal(99, from.Port)
-        End Using
+    Public Sub SendUdpReachesWaitForUdpOnTheSameHost()
+        Dim service As New UdpService()
+        Dim wait = Task.Run(Function() service.WaitForUDP())
+        For i = 1 To 50
+            service.SendUDP("hello", "127.0.0.1")
+            If wait.Wait(100) Then Exit For
+        Next
+        Assert.True(wait.IsCompleted)
+        Assert.Equal("hello", CStr(wait.Result))
     End Sub
 End Class
