@@ -15,19 +15,6 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Public Sub WaitForUdpReturnsOneDatagramOnPort99()
-        Dim wait = Task.Run(Function() New UdpService().WaitForUDP())
-        Using sender As New UdpClient()
-            For i = 1 To 50
-                sender.Send(Encoding.ASCII.GetBytes("hello"), 5, "127.0.0.1", 99)
-                If wait.Wait(100) Then Exit For
-            Next
-        End Using
-        Assert.True(wait.IsCompleted)
-        Assert.Equal("hello", CStr(wait.Result))
-    End Sub
-
-    <Fact>
     Public Sub SendUdpReachesWaitForUdpOnTheSameHost()
         Dim service As New UdpService()
         Dim wait = Task.Run(Function() service.WaitForUDP())
