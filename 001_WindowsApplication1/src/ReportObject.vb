@@ -1,12 +1,9 @@
 Public Class ReportObject
-    ''' <summary>
-    ''' Only the setter writes this field, so it holds a String or Nothing.
-    ''' </summary>
-    Private _message As Object
+    Private _message As String
 
     Public Property Message As String
         Get
-            Return CStr(_message)
+            Return _message
         End Get
         Set(ByVal value As String)
             _message = value

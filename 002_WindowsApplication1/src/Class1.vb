@@ -4,7 +4,7 @@ Imports WindowsApplication1.ReportObject
 
 
 Public Class ReportObject
-    Private _msg
+    Private _msg As String
     Public Property Message As String
         Get
             Return _msg
